@@ -798,3 +798,32 @@ Public Class SessionCondition
         xmlCondNode.Attributes.Append(xmlAttribute)
     End Sub
 End Class
+
+''' <summary>
+''' The task settings that are chosen from a list. The XML holds them as numbers.
+''' </summary>
+Public Class MyTypes
+    Public Enum AngleMode
+        Random
+    End Enum
+
+    Public Enum TypingRequirement
+        NoRequirement
+    End Enum
+
+    Public Enum DisplayOrder
+        Random
+    End Enum
+
+    Public Enum BlockTransitionMode
+        NoTransition
+    End Enum
+
+    Public Enum TunnelPath
+        Linear
+    End Enum
+
+    Public Enum TunnelDirection
+        ClockWise
+    End Enum
+End Class

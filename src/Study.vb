@@ -48,6 +48,14 @@ Public Class Categories
 #End Region
 End Class
 
+Public Class Category
+    Public Name As String
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+End Class
+
 '******************************************************************************************
 'summary
 'Collection of SubCategory objects
@@ -89,6 +97,14 @@ Public Class SubCategories
 #End Region
 End Class
 
+Public Class SubCategory
+    Public Name As String
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+End Class
+
 '******************************************************************************************
 'summary
 'Collection of agendas
@@ -128,6 +144,22 @@ Public Class Agendas
         Return Nothing
     End Function
 #End Region
+End Class
+
+'******************************************************************************************
+'summary
+'An agenda of a study
+Public Class Agenda
+    Public Name As String
+
+    ''' <summary>
+    ''' Adds only the Name attribute, onto the Agenda element that Study.ToXml creates and appends.
+    ''' </summary>
+    Public Sub ToXml(ByVal xmlDocNode As XmlDocument, ByVal xmlAgendaNode As XmlElement)
+        Dim xmlAttribute As XmlAttribute = xmlDocNode.CreateAttribute("Name")
+        xmlAttribute.Value = Name
+        xmlAgendaNode.Attributes.Append(xmlAttribute)
+    End Sub
 End Class
 
 '***************************************************************************************************

@@ -206,6 +206,13 @@ Public Class DropObject
     End Sub
 End Class
 
+''' <summary>
+''' Settings for the dragged object; they have the same shape as the drop target's.
+''' </summary>
+Public Class DragObject
+    Inherits DropObject
+End Class
+
 ' Tunneling task'
 Public Class Tunneling
     Inherits PointingTask
