@@ -159,7 +159,7 @@ Public Class CombinedTypingPointing
         xmlElementTemp.AppendChild(xmlTextTemp)
         xmlElementSelf.AppendChild(xmlElementTemp)
 
-        Return Nothing
+        Return xmlElementSelf
 
 
     End Function

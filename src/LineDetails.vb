@@ -80,7 +80,7 @@ Public Class LineDetails
         Try
             ' Example: 3 backspaces while typing 30 characters gives 33 / 30 = 1.1 keys per
             ' character.
-            objLineOutputParam.dKeysPerChar = (objLineInputParam.iBackspaceCount + objLineInputParam.iTypedStringLen) / objLineInputParam.iTypedStringLen
+            objLineOutputParam.dKeysPerChar = CDbl((objLineInputParam.iBackspaceCount + objLineInputParam.iTypedStringLen) / CDec(objLineInputParam.iTypedStringLen))
         Catch CalcKeysPerCharExp As DivideByZeroException
             objLineOutputParam.dKeysPerChar = 0.0
         End Try
@@ -97,7 +97,7 @@ Public Class LineDetails
                 NumberOfKeyPressToBeDone = objLineOutputParam.iReferenceStringLength
             End If
 
-            objLineOutputParam.dErrorRatePercent = (objLineOutputParam.iMSD / NumberOfKeyPressToBeDone) * 100
+            objLineOutputParam.dErrorRatePercent = CDbl(objLineOutputParam.iMSD / CDec(NumberOfKeyPressToBeDone)) * 100
             ' Negative results are clamped to 0.
             If objLineOutputParam.dErrorRatePercent < 0 Then
                 objLineOutputParam.dErrorRatePercent = 0

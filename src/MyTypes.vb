@@ -152,7 +152,7 @@ Public Class DragDrop
         xmlAttribute.AppendChild(xmlTextNdoe)
         xmlNode.AppendChild(xmlAttribute)
 
-        Return Nothing
+        Return xmlNode
 
     End Function
 End Class
@@ -739,7 +739,7 @@ Public Class SessionParticipants
     End Function
 
     Public Function toStringArray() As String()
-        Dim retParticipant(InnerList.Count) As String
+        Dim retParticipant(InnerList.Count - 1) As String
         Dim indexParticipant As Integer
         Dim myParticipant As SessionParticipant
         indexParticipant = 0

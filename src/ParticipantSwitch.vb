@@ -67,7 +67,12 @@ Public Class ParticipantSwitch
         nds = xmlParams.GetElementsByTagName("Message")
         For Each nd In nds
             If nd.ParentNode Is xmlParams Then
-                Message = nd.FirstChild.Value
+                ' An empty element means empty text, which is how ToXML stores a blank Message.
+                If nd.FirstChild Is Nothing Then
+                    Message = ""
+                Else
+                    Message = nd.FirstChild.Value
+                End If
             End If
         Next
 
@@ -88,7 +93,11 @@ Public Class ParticipantSwitch
         nds = xmlParams.GetElementsByTagName("Str")
         For Each nd In nds
             If nd.ParentNode Is xmlParams Then
-                Str = nd.FirstChild.Value
+                If nd.FirstChild Is Nothing Then
+                    Str = ""
+                Else
+                    Str = nd.FirstChild.Value
+                End If
             End If
         Next
 

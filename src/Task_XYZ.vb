@@ -29,8 +29,8 @@ Public Class Questionnaire
     ''' sName is converted to an Integer index into arrQSummaryList. Text that is not a number
     ''' throws, and an index outside 0 to Count-1 throws.
     ''' </summary>
-    Public Function GetQSummaryList(ByVal sName As String) As ArrayList
-        Return CType(arrQSummaryList(CType(sName, Integer)), ArrayList)
+    Public Function GetQSummaryList(ByVal sName As String) As String
+        Return CType(arrQSummaryList(CType(sName, Integer)), String)
     End Function
     ''' <summary>
     ''' Copies only Name and the summary list. The list is assigned, not copied, so both
@@ -150,8 +150,13 @@ Public Class Questionnaire
 
             If xmlNode.ParentNode Is xmlParams Then
 
-                ' Expects text content. With several UrlValue children, the last one wins.
-                strUrl = xmlNode.FirstChild.Value
+                ' An empty element reads as String.Empty. With several UrlValue children, the
+                ' last one wins.
+                If xmlNode.FirstChild Is Nothing Then
+                    strUrl = String.Empty
+                Else
+                    strUrl = xmlNode.FirstChild.Value
+                End If
 
             End If
         Next

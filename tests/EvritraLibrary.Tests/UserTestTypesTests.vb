@@ -1,4 +1,4 @@
-Public Class TunnelingTests
+Public Class UserTestTypesTests
     <Fact>
     Public Sub SavedTunnelingWithDragLoadsIntoNewTask()
         Dim doc As New XmlDocument
