@@ -47,4 +47,51 @@ Public Class Task_XYZTests
 
         Assert.Equal(String.Empty, loaded.strUrl)
     End Sub
+
+    <Fact>
+    Public Sub LoadSkipsUnknownTypeAndBlankSummary()
+        Dim task As New Questionnaire
+        task.arrQDetails.Add(New LikertScale With {.Type = "Slider"})
+        task.arrQDetails.Add(New InstructionText With {.Type = "Instruction Page"})
+        task.AddItem("A")
+        task.AddItem(" ")
+        task.AddItem("B")
+        Dim params As XmlElement = task.ToXml(New XmlDocument)
+
+        Dim loaded As New Questionnaire
+        loaded.LoadXml(params)
+
+        Assert.Equal(3, params("SummaryList").ChildNodes.Count)
+        Assert.IsType(Of InstructionText)(Assert.Single(loaded.arrQDetails))
+        Assert.Equal(New Object() {"A", "B"}, loaded.arrQSummaryList.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AssignCopiesQuestionnaireAndEachQuestionKind()
+        Dim source As New Questionnaire With {.Name = "Survey"}
+        source.AddItem("Overall")
+        Dim task As New Questionnaire
+        task.AssignQuestionnaireValues(source)
+        Assert.Equal("Survey", task.Name)
+        Assert.Same(source.arrQSummaryList, task.arrQSummaryList)
+
+        Dim likert As New LikertScale
+        likert.AssignLikertScaleValues(New LikertScale With {.strQuestionId = "L", .Answer = 4, .strDescriptor = "Agree"})
+        Assert.Equal("L4Agree", likert.strQuestionId & likert.Answer & likert.strDescriptor)
+        Dim choice As New MultipleChoice
+        choice.AssignMultipleChoiceValues(New MultipleChoice With {.strQuestion = "Pick", .iChoiceNo = 3, .boolMulti = False})
+        Assert.Equal("Pick3False", choice.strQuestion & choice.iChoiceNo & choice.boolMulti)
+        Dim fill As New FillIn
+        fill.AssignFillInValues(New FillIn With {.strQuestion = "Age", .nDataType = 1})
+        Assert.Equal("Age1", fill.strQuestion & fill.nDataType)
+        Dim rank As New RankOrder
+        rank.AssignRankOrderValues(New RankOrder With {.iTotalChips = 10, .strAnswer = "2,1"})
+        Assert.Equal("102,1", rank.iTotalChips & rank.strAnswer)
+        Dim text As New InstructionText
+        text.AssignInstructionValues(New InstructionText With {.strQuestion = "Read"})
+        Assert.Equal("Read", text.strQuestion)
+        Dim picture As New Picture
+        picture.AssignPictureValues(New Picture With {.strQuestionId = "P"})
+        Assert.Equal("P", picture.strQuestionId)
+    End Sub
 End Class
