@@ -87,7 +87,7 @@ Public Class CombinedTypingPointing
     Public Sub AssignCombinedValues(ByVal objCombinedTypingPointing As CombinedTypingPointing)
 
         'assign pointing variables
-        AssignPointingTaskValues(objCombinedTypingPointing)
+        AssignValues(objCombinedTypingPointing)
 
         'assign typing variables
         strFileName = objCombinedTypingPointing.strFileName

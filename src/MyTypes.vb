@@ -109,6 +109,10 @@ Public Class DragDrop
         Drag.AssignValues(objItemDrapDrop.Drag)
         Drop = New DropObject
         Drop.AssignValues(objItemDrapDrop.Drop)
+        IncludeTrajData = objItemDrapDrop.IncludeTrajData
+        TrajTimeBased = objItemDrapDrop.TrajTimeBased
+        IncludeTA = objItemDrapDrop.IncludeTA
+        TrajSampRate = objItemDrapDrop.TrajSampRate
     End Sub
 
     ''' <summary>
@@ -283,7 +287,8 @@ Public Class TargetAcquisition
     End Sub
 
     ''' <summary>
-    ''' Copies the base task fields and Drop from objItemTargetAcq into this instance.
+    ''' Copies the base task fields, Drop and the other settings from objItemTargetAcq into this
+    ''' instance.
     ''' </summary>
     Public Sub AssignValues(ByVal objItemTargetAcq As TargetAcquisition)
         CategoryName = objItemTargetAcq.CategoryName
@@ -295,6 +300,15 @@ Public Class TargetAcquisition
         ' A new DropObject is filled instead of reusing the source's instance.
         Drop = New DropObject
         Drop.AssignValues(objItemTargetAcq.Drop)
+        StartingPoint = objItemTargetAcq.StartingPoint
+        AxisVertical = objItemTargetAcq.AxisVertical
+        AxisHorizon = objItemTargetAcq.AxisHorizon
+        AxisDiagonal = objItemTargetAcq.AxisDiagonal
+        Size = objItemTargetAcq.Size
+        Distance = objItemTargetAcq.Distance
+        IncludeTrajData = objItemTargetAcq.IncludeTrajData
+        TrajTimeBased = objItemTargetAcq.TrajTimeBased
+        TrajSampRate = objItemTargetAcq.TrajSampRate
     End Sub
     ''' <summary>
     ''' Builds the base task element and appends Drop and the scalar settings. Drop must be set

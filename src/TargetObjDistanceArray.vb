@@ -31,8 +31,10 @@ Public Class TargetObjDistanceArray
         End If
     End Sub
 
+    ' One generator for all calls, so calls close together in time do not repeat a value.
+    Private Shared rnd As New Random()
+
     Public Function RandomizeDistance(iMinVal As Integer, iMaxVal As Integer) As Integer
-        Dim rnd As New Random()
         Dim iDistance As Integer
         ' The upper bound is exclusive: (5, 10) returns a value from 5 to 9.
         iDistance = rnd.Next(iMinVal, iMaxVal)

@@ -439,12 +439,16 @@ Public Class Tunneling
         AxisVertical = objItemTunneling.AxisVertical
         AxisHorizon = objItemTunneling.AxisHorizon
         AxisDiagonal = objItemTunneling.AxisDiagonal
+        Angle = objItemTunneling.Angle
 		' Drag gets its own instance instead of the source's reference, so later replacing one
 		' task's Drag does not affect the other task.
 		Drag = New DragObject
 		Drag.AssignValues(objItemTunneling.Drag)
 		Direction = objItemTunneling.Direction
         Onscreen = objItemTunneling.Onscreen
+        IncludeTrajData = objItemTunneling.IncludeTrajData
+        TrajTimeBased = objItemTunneling.TrajTimeBased
+        TrajSampRate = objItemTunneling.TrajSampRate
     End Sub
 
     Public Overrides Function ToXml(ByVal xmlDocNode As XmlDocument) As XmlElement

@@ -8,6 +8,8 @@ Public Class CombinedTypingPointingTests
         source.strFileName = "words.txt"
         source.iBackspaceCount = 4
         source.CombDrop.Gap = "9"
+        source.Size = "50"
+        source.IncludeTrajData = True
         Dim task As New CombinedTypingPointing
         task.AssignCombinedDefaultValues()
         task.AssignCombinedValues(source)
@@ -25,6 +27,7 @@ Public Class CombinedTypingPointingTests
         Assert.Equal(4, loaded.iBackspaceCount)
         Assert.Equal(80, loaded.iTypingPercent)
         Assert.Equal("9", loaded.CombDrop.Gap)
-        Assert.Equal("0", loaded.Size)
+        Assert.Equal("50", loaded.Size)
+        Assert.True(loaded.IncludeTrajData)
     End Sub
 End Class

@@ -8,11 +8,11 @@ Public Class MyTypesTests
         source.Drag.strSize = "20"
         source.Drop.Distance = "300"
         source.Drop.AxisHorizon = True
+        source.TrajSampRate = 25
+        source.IncludeTA = True
         Dim task As New DragDrop
         task.AssignDragDropValues(source)
         Assert.NotSame(source.Drag, task.Drag)
-        task.TrajSampRate = 25
-        task.IncludeTA = True
 
         Dim doc As New XmlDocument
         Dim params As XmlElement = task.ToXml(doc)
@@ -37,12 +37,13 @@ Public Class MyTypesTests
         source.Name = "Hit targets"
         source.TimeDelay = 500
         source.Drop.strSize = "32"
+        source.Size = " 40 "
+        source.Distance = Nothing
+        source.AxisVertical = True
+        source.TrajTimeBased = True
         Dim task As New TargetAcquisition
         task.AssignValues(source)
         Assert.NotSame(source.Drop, task.Drop)
-        task.Size = " 40 "
-        task.Distance = Nothing
-        task.AxisVertical = True
 
         Dim params As XmlElement = task.ToXml(New XmlDocument)
         Dim loaded As New TargetAcquisition
@@ -55,6 +56,7 @@ Public Class MyTypesTests
         Assert.Equal("40", loaded.Size)
         Assert.Equal("", loaded.Distance)
         Assert.True(loaded.AxisVertical)
+        Assert.True(loaded.TrajTimeBased)
         Assert.Equal(MyTypes.AngleMode.Random, loaded.StartingPoint)
     End Sub
 

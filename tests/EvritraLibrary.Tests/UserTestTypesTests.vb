@@ -10,10 +10,12 @@ Public Class UserTestTypesTests
         source.AxisVertical = True
         source.Drag.Gap = "7"
         source.Drag.Size = 25
+        source.Angle = "45"
+        source.IncludeTrajData = True
+        source.TrajSampRate = 25
         Dim task As New Tunneling
         task.LoadTunnelingValues(source)
         Assert.NotSame(source.Drag, task.Drag)
-        task.Angle = "45"
 
         Dim doc As New XmlDocument
         Dim params As XmlElement = task.ToXml(doc)
@@ -29,6 +31,8 @@ Public Class UserTestTypesTests
         Assert.Equal("30", loaded.Width)
         Assert.Equal("12", loaded.Gap)
         Assert.Equal("45", loaded.Angle)
+        Assert.True(loaded.IncludeTrajData)
+        Assert.Equal(25, loaded.TrajSampRate)
         Assert.True(loaded.AxisVertical)
         Assert.Equal("7", loaded.Drag.Gap)
         Assert.Equal(CShort(25), loaded.Drag.Size)
