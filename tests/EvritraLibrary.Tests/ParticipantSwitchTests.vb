@@ -20,5 +20,9 @@ Public Class ParticipantSwitchTests
         Assert.Equal("", loaded.Str)
         Assert.True(loaded.Confirmation)
         Assert.Equal(2.5D, loaded.Delay)
+
+        switch.Message = ""
+        loaded.LoadXml(switch.ToXML(New XmlDocument))
+        Assert.Equal("", loaded.Message)
     End Sub
 End Class
