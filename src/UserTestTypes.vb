@@ -111,10 +111,10 @@ Public Class DropObject
     ''' each of those elements.
     ''' </summary>
     Public Sub LoadDefaultValues()
-        Gap = CStr(0)
+        Gap = "0"
         Size = 0
         strSize = "0"
-        Distance = CStr(0)
+        Distance = "0"
         strTargetDistance = "0"
         Angle = MyTypes.AngleMode.Random
         AxisDiagonal = False
@@ -257,9 +257,9 @@ Public Class Tunneling
         CrossBoundary = False
         PathType = MyTypes.TunnelPath.Linear
         Name = ""
-        PathDiameter = CStr(0)
-        Width = CStr(0)
-        Gap = CStr(0)
+        PathDiameter = "0"
+        Width = "0"
+        Gap = "0"
         StartingPoint = MyTypes.AngleMode.Random
         AxisVertical = False
         AxisHorizon = False
