@@ -113,14 +113,14 @@ Public Class Breaks
         xmlElementTemp = xmlDocNode.CreateElement("StartText")
         ' Whitespace-only text becomes an empty element, and other text is trimmed. Leading and
         ' trailing spaces are lost on save and reload.
-        If StartText IsNot Nothing AndAlso StartText.ToString.Trim.Length > 0 Then
+        If StartText IsNot Nothing AndAlso StartText.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(StartText.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If
         xmlElementParams.AppendChild(xmlElementTemp)
 
         xmlElementTemp = xmlDocNode.CreateElement("EndText")
-        If EndText IsNot Nothing AndAlso EndText.ToString.Trim.Length > 0 Then
+        If EndText IsNot Nothing AndAlso EndText.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(EndText.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If

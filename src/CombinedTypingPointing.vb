@@ -135,7 +135,7 @@ Public Class CombinedTypingPointing
         xmlElementTemp = xmlDocNode.CreateElement("strFileName")
         ' Whitespace-only names are written as an empty element, and other names are trimmed
         ' before saving.
-        If strFileName IsNot Nothing AndAlso strFileName.ToString.Trim.Length > 0 Then
+        If strFileName IsNot Nothing AndAlso strFileName.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(strFileName.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If

@@ -72,7 +72,7 @@ Public Class FillIn
         ' The answer is saved trimmed; a blank answer becomes an empty element, which LoadXml
         ' reads back as "".
         If Answer.Trim.Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Answer.Trim.ToString)
+            xmlTextNode = xmlDocNode.CreateTextNode(Answer.Trim)
             xmlElementNode.AppendChild(xmlTextNode)
         End If
         xmlElement.AppendChild(xmlElementNode)

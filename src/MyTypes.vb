@@ -351,15 +351,15 @@ Public Class TargetAcquisition
         ' A blank or Nothing Size is written as an empty element, and LoadXml turns that back
         ' into "". So Nothing comes back as "" after a round trip. Surrounding spaces are
         ' dropped: " 12 " is saved as "12".
-        If Size IsNot Nothing AndAlso Size.ToString.Trim.Length > 0 Then
-            xmlTextNdoe = xmlDocNode.CreateTextNode(Size.ToString.Trim)
+        If Size IsNot Nothing AndAlso Size.Trim.Length > 0 Then
+            xmlTextNdoe = xmlDocNode.CreateTextNode(Size.Trim)
             xmlAttribute.AppendChild(xmlTextNdoe)
         End If
         xmlNode.AppendChild(xmlAttribute)
 
         xmlAttribute = xmlDocNode.CreateElement("Distance")
-        If Distance IsNot Nothing AndAlso Distance.ToString.Trim.Length > 0 Then
-            xmlTextNdoe = xmlDocNode.CreateTextNode(Distance.ToString.Trim)
+        If Distance IsNot Nothing AndAlso Distance.Trim.Length > 0 Then
+            xmlTextNdoe = xmlDocNode.CreateTextNode(Distance.Trim)
             xmlAttribute.AppendChild(xmlTextNdoe)
         End If
         xmlNode.AppendChild(xmlAttribute)

@@ -68,7 +68,7 @@ Public Class OnScreenInstruction
         xmlElementTemp = xmlDocNode.CreateElement("InstructionText")
         ' Blank text is saved as an empty element, which LoadXml reads back as an empty string.
         ' Other text is trimmed.
-        If Me.InstructionText IsNot Nothing AndAlso Me.InstructionText.ToString.Trim.Length > 0 Then
+        If Me.InstructionText IsNot Nothing AndAlso Me.InstructionText.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(Me.InstructionText.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If

@@ -136,7 +136,7 @@ Public Class ParticipantSwitch
 
         xmlElementTemp = xmlDocNode.CreateElement("Message")
         ' Blank Message and Str are saved as empty elements, and non-blank text is trimmed.
-        If Message IsNot Nothing AndAlso Message.ToString.Trim.Length > 0 Then
+        If Message IsNot Nothing AndAlso Message.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(Message.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If
@@ -153,7 +153,7 @@ Public Class ParticipantSwitch
         xmlElementParams.AppendChild(xmlElementTemp)
 
         xmlElementTemp = xmlDocNode.CreateElement("Str")
-        If Str IsNot Nothing AndAlso Str.ToString.Trim.Length > 0 Then
+        If Str IsNot Nothing AndAlso Str.Trim.Length > 0 Then
             xmlTextTemp = xmlDocNode.CreateTextNode(Str.Trim)
             xmlElementTemp.AppendChild(xmlTextTemp)
         End If

@@ -128,7 +128,7 @@ Public Class RankOrder
         xmlElementNode = xmlDocNode.CreateElement("strDescriptor")
         ' Saved trimmed; a blank descriptor becomes an empty element, read back as "".
         If strDescriptor.Trim.Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(strDescriptor.Trim.ToString)
+            xmlTextNode = xmlDocNode.CreateTextNode(strDescriptor.Trim)
             xmlElementNode.AppendChild(xmlTextNode)
         End If
         xmlElement.AppendChild(xmlElementNode)
@@ -152,7 +152,7 @@ Public Class RankOrder
         xmlElementNode = xmlDocNode.CreateElement("strAnswer")
         ' Saved trimmed; a blank answer becomes an empty element, read back as "".
         If strAnswer.Trim.Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(strAnswer.Trim.ToString)
+            xmlTextNode = xmlDocNode.CreateTextNode(strAnswer.Trim)
             xmlElementNode.AppendChild(xmlTextNode)
         End If
         xmlElement.AppendChild(xmlElementNode)

@@ -192,7 +192,7 @@ Public Class Questionnaire
             ' Summaries are trimmed. A blank one still gets an empty Summary element, so the
             ' number of elements written matches the list.
             If strText.Trim.Length > 0 Then
-                xmlText = xmlDocNode.CreateTextNode(strText.Trim.ToString())
+                xmlText = xmlDocNode.CreateTextNode(strText.Trim)
                 xmlElementText.AppendChild(xmlText)
             End If
             xmlElement.AppendChild(xmlElementText)
@@ -268,14 +268,14 @@ Public Class Question
         Dim xmlText As XmlText
         ' A blank value gives an empty element, which LoadXml reads back as "".
         If strQuestion.Trim.Length > 0 Then
-            xmlText = xmlDocNode.CreateTextNode(strQuestion.Trim.ToString())
+            xmlText = xmlDocNode.CreateTextNode(strQuestion.Trim)
             xmlElement.AppendChild(xmlText)
         End If
         xmlQuestion.AppendChild(xmlElement)
 
         xmlElement = xmlDocNode.CreateElement("strQuestionId")
         If strQuestionId.Trim.Length > 0 Then
-            xmlText = xmlDocNode.CreateTextNode(strQuestionId.Trim.ToString())
+            xmlText = xmlDocNode.CreateTextNode(strQuestionId.Trim)
             xmlElement.AppendChild(xmlText)
         End If
         xmlQuestion.AppendChild(xmlElement)
@@ -370,7 +370,7 @@ Public Class LikertScale
 
         xmlElement = xmlDocNode.CreateElement("strDescriptor")
         If strDescriptor.Trim.Length > 0 Then
-            xmlText = xmlDocNode.CreateTextNode(strDescriptor.Trim.ToString())
+            xmlText = xmlDocNode.CreateTextNode(strDescriptor.Trim)
             xmlElement.AppendChild(xmlText)
         End If
         xmlQuestion.AppendChild(xmlElement)
@@ -476,14 +476,14 @@ Public Class MultipleChoice
 
         xmlElement = xmlDocNode.CreateElement("strAnswer")
         If strAnswer.Trim.Length > 0 Then
-            xmlText = xmlDocNode.CreateTextNode(strAnswer.Trim.ToString())
+            xmlText = xmlDocNode.CreateTextNode(strAnswer.Trim)
             xmlElement.AppendChild(xmlText)
         End If
         xmlQuestion.AppendChild(xmlElement)
 
         xmlElement = xmlDocNode.CreateElement("strChoicesText")
         If strChoicesText.Trim.Length > 0 Then
-            xmlText = xmlDocNode.CreateTextNode(strChoicesText.Trim.ToString())
+            xmlText = xmlDocNode.CreateTextNode(strChoicesText.Trim)
             xmlElement.AppendChild(xmlText)
         End If
         xmlQuestion.AppendChild(xmlElement)

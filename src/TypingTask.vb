@@ -134,8 +134,8 @@ Public Class TypingTask
         xmlParamsNode = xmlDocNode.CreateElement("strFileName")
         ' The Nothing check comes before Trim; the file name is saved trimmed.
         If Not strFileName Is Nothing AndAlso _
-           strFileName.ToString.Trim.Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(strFileName.ToString.Trim)
+           strFileName.Trim.Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(strFileName.Trim)
             xmlParamsNode.AppendChild(xmlTextNode)
         End If
 

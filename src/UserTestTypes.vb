@@ -149,8 +149,8 @@ Public Class DropObject
         xmlElemNode = xmlDocNode.CreateElement("Gap")
         ' Null or whitespace-only text produces an empty element, which LoadXml reads back as "".
         ' Other text is trimmed, so " 12 " is saved as "12".
-        If Gap IsNot Nothing AndAlso Gap.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Gap.ToString().Trim())
+        If Gap IsNot Nothing AndAlso Gap.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(Gap.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
@@ -163,21 +163,21 @@ Public Class DropObject
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("strSize")
-        If strSize IsNot Nothing AndAlso strSize.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(strSize.ToString().Trim())
+        If strSize IsNot Nothing AndAlso strSize.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(strSize.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("Distance")
-        If Distance IsNot Nothing AndAlso Distance.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Distance.ToString().Trim())
+        If Distance IsNot Nothing AndAlso Distance.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(Distance.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
         xmlElemNode = xmlDocNode.CreateElement("strTargetDistance")
-        If strTargetDistance IsNot Nothing AndAlso strTargetDistance.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(strTargetDistance.ToString().Trim())
+        If strTargetDistance IsNot Nothing AndAlso strTargetDistance.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(strTargetDistance.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
@@ -476,8 +476,8 @@ Public Class Tunneling
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("Width")
-        If Width IsNot Nothing AndAlso Width.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Width.ToString().Trim())
+        If Width IsNot Nothing AndAlso Width.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(Width.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
@@ -488,22 +488,22 @@ Public Class Tunneling
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("PathDiameter")
-        If PathDiameter IsNot Nothing AndAlso PathDiameter.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(PathDiameter.ToString().Trim())
+        If PathDiameter IsNot Nothing AndAlso PathDiameter.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(PathDiameter.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("Gap")
-        If Gap IsNot Nothing AndAlso Gap.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Gap.ToString().Trim())
+        If Gap IsNot Nothing AndAlso Gap.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(Gap.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
 
         xmlElemNode = xmlDocNode.CreateElement("Angle")
-        If Angle IsNot Nothing AndAlso Angle.ToString().Trim().Length > 0 Then
-            xmlTextNode = xmlDocNode.CreateTextNode(Angle.ToString().Trim())
+        If Angle IsNot Nothing AndAlso Angle.Trim().Length > 0 Then
+            xmlTextNode = xmlDocNode.CreateTextNode(Angle.Trim())
             xmlElemNode.AppendChild(xmlTextNode)
         End If
         xmlParentNode.AppendChild(xmlElemNode)
