@@ -121,40 +121,40 @@ Public Class DragDrop
     ''' </summary>
     Overrides Function ToXml(ByVal xmlDocNode As System.Xml.XmlDocument) As System.Xml.XmlElement
 
-        Dim xmlAttribute As Xml.XmlElement
+        Dim xmlElemNode As Xml.XmlElement
         Dim xmlNode As System.Xml.XmlElement
         xmlNode = MyBase.ToXml(xmlDocNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("Drag")
-        Drag.ToXml(xmlDocNode, xmlAttribute)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("Drag")
+        Drag.ToXml(xmlDocNode, xmlElemNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("Drop")
-        Drop.ToXml(xmlDocNode, xmlAttribute)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("Drop")
+        Drop.ToXml(xmlDocNode, xmlElemNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        Dim xmlTextNdoe As System.Xml.XmlText
+        Dim xmlTextNode As System.Xml.XmlText
 
-        xmlAttribute = xmlDocNode.CreateElement("IncludeTrajData")
+        xmlElemNode = xmlDocNode.CreateElement("IncludeTrajData")
         ' Booleans are written as "True" or "False", which CBool in LoadXml reads back.
-        xmlTextNdoe = xmlDocNode.CreateTextNode(IncludeTrajData.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlTextNode = xmlDocNode.CreateTextNode(IncludeTrajData.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("TrajTimeBased")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(TrajTimeBased.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("TrajTimeBased")
+        xmlTextNode = xmlDocNode.CreateTextNode(TrajTimeBased.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("TrajSampRate")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(TrajSampRate.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("TrajSampRate")
+        xmlTextNode = xmlDocNode.CreateTextNode(TrajSampRate.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("IncludeTA")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(IncludeTA.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("IncludeTA")
+        xmlTextNode = xmlDocNode.CreateTextNode(IncludeTA.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
         Return xmlNode
 
@@ -315,69 +315,69 @@ Public Class TargetAcquisition
     ''' before this is called.
     ''' </summary>
     Overrides Function ToXml(ByVal xmlDocNode As System.Xml.XmlDocument) As System.Xml.XmlElement
-        Dim xmlAttribute As Xml.XmlElement
+        Dim xmlElemNode As Xml.XmlElement
         Dim xmlNode As System.Xml.XmlElement
         xmlNode = MyBase.ToXml(xmlDocNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("Drop")
-        Drop.ToXml(xmlDocNode, xmlAttribute)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("Drop")
+        Drop.ToXml(xmlDocNode, xmlElemNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        Dim xmlTextNdoe As System.Xml.XmlText
-        xmlAttribute = xmlDocNode.CreateElement("StartingPoint")
+        Dim xmlTextNode As System.Xml.XmlText
+        xmlElemNode = xmlDocNode.CreateElement("StartingPoint")
         ' The "d" format writes the enum's number rather than its name, so that the CType in
         ' LoadXml can read it back.
-        xmlTextNdoe = xmlDocNode.CreateTextNode(StartingPoint.ToString("d"))
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlTextNode = xmlDocNode.CreateTextNode(StartingPoint.ToString("d"))
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("AxisVertical")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(AxisVertical.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("AxisVertical")
+        xmlTextNode = xmlDocNode.CreateTextNode(AxisVertical.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("AxisHorizon")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(AxisHorizon.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("AxisHorizon")
+        xmlTextNode = xmlDocNode.CreateTextNode(AxisHorizon.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("AxisDiagonal")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(AxisDiagonal.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("AxisDiagonal")
+        xmlTextNode = xmlDocNode.CreateTextNode(AxisDiagonal.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("Size")
+        xmlElemNode = xmlDocNode.CreateElement("Size")
 
         ' A blank or Nothing Size is written as an empty element, and LoadXml turns that back
         ' into "". So Nothing comes back as "" after a round trip. Surrounding spaces are
         ' dropped: " 12 " is saved as "12".
         If Size IsNot Nothing AndAlso Size.Trim.Length > 0 Then
-            xmlTextNdoe = xmlDocNode.CreateTextNode(Size.Trim)
-            xmlAttribute.AppendChild(xmlTextNdoe)
+            xmlTextNode = xmlDocNode.CreateTextNode(Size.Trim)
+            xmlElemNode.AppendChild(xmlTextNode)
         End If
-        xmlNode.AppendChild(xmlAttribute)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("Distance")
+        xmlElemNode = xmlDocNode.CreateElement("Distance")
         If Distance IsNot Nothing AndAlso Distance.Trim.Length > 0 Then
-            xmlTextNdoe = xmlDocNode.CreateTextNode(Distance.Trim)
-            xmlAttribute.AppendChild(xmlTextNdoe)
+            xmlTextNode = xmlDocNode.CreateTextNode(Distance.Trim)
+            xmlElemNode.AppendChild(xmlTextNode)
         End If
-        xmlNode.AppendChild(xmlAttribute)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("IncludeTrajData")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(IncludeTrajData.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("IncludeTrajData")
+        xmlTextNode = xmlDocNode.CreateTextNode(IncludeTrajData.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("TrajTimeBased")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(TrajTimeBased.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("TrajTimeBased")
+        xmlTextNode = xmlDocNode.CreateTextNode(TrajTimeBased.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
-        xmlAttribute = xmlDocNode.CreateElement("TrajSampRate")
-        xmlTextNdoe = xmlDocNode.CreateTextNode(TrajSampRate.ToString)
-        xmlAttribute.AppendChild(xmlTextNdoe)
-        xmlNode.AppendChild(xmlAttribute)
+        xmlElemNode = xmlDocNode.CreateElement("TrajSampRate")
+        xmlTextNode = xmlDocNode.CreateTextNode(TrajSampRate.ToString)
+        xmlElemNode.AppendChild(xmlTextNode)
+        xmlNode.AppendChild(xmlElemNode)
 
         Return xmlNode
     End Function
