@@ -59,9 +59,7 @@ Public Class LineDetails
     Public objLineInputParam As New LineInputParam
     Public objLineOutputParam As New LineOutputParam
     Public Sub CalcKeyPressTime()
-        Dim objKeyPressTime As TimeSpan
-        objKeyPressTime = objLineInputParam.dEndTime.Subtract(objLineInputParam.dStartTime)
-        objLineOutputParam.dKeyPressTime = objKeyPressTime.TotalSeconds
+        objLineOutputParam.dKeyPressTime = objLineInputParam.dEndTime.Subtract(objLineInputParam.dStartTime).TotalSeconds
     End Sub
 
     Public Sub CalcCharPerSec()

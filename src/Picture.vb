@@ -24,8 +24,6 @@ Public Class Picture
     End Sub
     'Takes the object and creates the xml element for them
     Public Overrides Function ToXml(ByVal xmlDocNode As System.Xml.XmlDocument) As System.Xml.XmlElement
-        Dim xmlElement As System.Xml.XmlElement
-        xmlElement = MyBase.ToXml(xmlDocNode)
-        Return xmlElement
+        Return MyBase.ToXml(xmlDocNode)
     End Function
 End Class

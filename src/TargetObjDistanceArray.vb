@@ -35,10 +35,8 @@ Public Class TargetObjDistanceArray
     Private Shared rnd As New Random()
 
     Public Function RandomizeDistance(iMinVal As Integer, iMaxVal As Integer) As Integer
-        Dim iDistance As Integer
         ' The upper bound is exclusive: (5, 10) returns a value from 5 to 9.
-        iDistance = rnd.Next(iMinVal, iMaxVal)
-        Return iDistance
+        Return rnd.Next(iMinVal, iMaxVal)
     End Function
 
 End Class
